@@ -74,6 +74,9 @@ Public Class frmMain
         ChangeEnabled(False)
         ' The legacy file functions read and write the text through the system default code page,
         ' so the saved file uses the same encoding as the one that was read.
+        ' Binary mode keeps whatever a longer file held beyond the new text, so an existing file
+        ' (the dialog has confirmed the overwrite) is removed first.
+        If GetFileExistence(Me.cdlSF.FileName) Then Kill(Me.cdlSF.FileName)
         FileOpen(fileNum, Me.cdlSF.FileName, OpenMode.Binary)
         FilePut(fileNum, s)
         FileClose(fileNum)

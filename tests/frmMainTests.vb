@@ -135,4 +135,13 @@ Public Class frmMainTests
         Assert.Equal(Encoding.UTF8.GetBytes(Converted), IO.File.ReadAllBytes(form.cdlSF.FileName))
     End Sub
 
+    <Fact>
+    Public Sub SaveOverALongerFileLeavesOnlyTheConvertedText()
+        Dim file As String = DropAndConvert(Sample)
+        form.cdlSF.FileName = file
+        Answer("Save", "OK")
+        form.btnSave.PerformClick()
+        Assert.Equal(Converted, IO.File.ReadAllText(file))
+    End Sub
+
 End Class
