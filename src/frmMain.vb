@@ -72,11 +72,11 @@ Public Class frmMain
         '保存
         Dim fileNum As Integer = FreeFile()
         ChangeEnabled(False)
-        ' The legacy file functions read and write the text through the system default code page,
-        ' so the saved file uses the same encoding as the one that was read.
         ' Binary mode keeps whatever a longer file held beyond the new text, so an existing file
         ' (the dialog has confirmed the overwrite) is removed first.
         If GetFileExistence(Me.cdlSF.FileName) Then Kill(Me.cdlSF.FileName)
+        ' The legacy file functions read and write the text through the system default code page,
+        ' so the saved file uses the same encoding as the one that was read.
         FileOpen(fileNum, Me.cdlSF.FileName, OpenMode.Binary)
         FilePut(fileNum, s)
         FileClose(fileNum)
