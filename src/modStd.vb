@@ -66,8 +66,11 @@ Module modStd
         DestPic.Height = MaxHeight
         DestPic.Width = MaxWidth
 
-        HdcSrc = SrcPic.CreateGraphics().GetHdc.ToInt32
-        HdcDest = DestPic.CreateGraphics().GetHdc.ToInt32
+        ' The Graphics are kept so that their device contexts can be released at the end.
+        Dim GrSrc As Graphics = SrcPic.CreateGraphics()
+        Dim GrDest As Graphics = DestPic.CreateGraphics()
+        HdcSrc = GrSrc.GetHdc.ToInt32
+        HdcDest = GrDest.GetHdc.ToInt32
 
         If ColorKey = -1 Then GetPix = modStd.GetPixel(HdcSrc, 0, 0) Else GetPix = ColorKey
 
@@ -80,6 +83,10 @@ Module modStd
             Next y
 
         Next x
+        GrSrc.ReleaseHdc()
+        GrSrc.Dispose()
+        GrDest.ReleaseHdc()
+        GrDest.Dispose()
 
     End Sub
 
@@ -122,6 +129,7 @@ Module modStd
             Next y
 
         Next x
+        SrcBMP.Dispose()
         DestPic.Image = DestBMP
 
     End Sub
@@ -165,9 +173,10 @@ Module modStd
     ''----------------------------------------------
     Public Function GetExt(ByVal filepath As String) As String
         Dim RPos As Integer
-        ' Cuts at the first dot: "a.TAR.gz" gives "tar.gz"; a name with no dot comes back whole in
-        ' lowercase.
-        RPos = InStr(1, filepath, ".")
+        ' Cuts at the last dot of the file name: "a.TAR.gz" gives "gz"; a name with no dot, or
+        ' with one only in a folder name, gives "".
+        RPos = InStrRev(filepath, ".")
+        If RPos <= InStrRev(filepath, "\") Then RPos = Len(filepath)
         GetExt = StrConv(Right(filepath, Len(filepath) - RPos), VbStrConv.Lowercase)
     End Function
     ''----------------------------------------------
@@ -180,10 +189,11 @@ Module modStd
 
         If Filename = "" Then RemoveExt = "" : Exit Function
 
-        ' Cuts at the first dot; a name without one is returned unchanged.
-        DDPos = InStr(1, Filename, ".")
+        ' Cuts at the last dot of the file name, as GetExt does; a name without one is returned
+        ' unchanged.
+        DDPos = InStrRev(Filename, ".")
 
-        If DDPos = 0 Then Return Filename Else RemoveExt = Left(Filename, DDPos - 1)
+        If DDPos <= InStrRev(Filename, "\") Then Return Filename Else RemoveExt = Left(Filename, DDPos - 1)
     End Function
     ''----------------------------------------------
     ''機能:ディレクトリパスだけを返す
