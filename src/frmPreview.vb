@@ -12,7 +12,7 @@ Public Class frmPreview
     End Sub
 
     Private Sub frmPreview_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        lblCaution.Text = "※データ量が大きいと、全てのデータを表示できない場合がありますが、" & vbLf & vbCr & "　変換、保存は全てのデータに対して行われます。"
+        lblCaution.Text = "※データ量が大きいと、全てのデータを表示できない場合がありますが、" & vbCrLf & "　変換、保存は全てのデータに対して行われます。"
     End Sub
 
     Private Sub lblCaution_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblCaution.Click
