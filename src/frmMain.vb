@@ -165,8 +165,8 @@ Public Class frmMain
         'すべての数字を半角に
         AllNumToHankaku(c)
 
-        '1桁目
-        If Me.IsNum(c(0)) = ON_ AndAlso Not Me.IsNum(c(1)) Then
+        '1桁目 (an empty text has none, and a one-character text has no second)
+        If strlen > 0 AndAlso Me.IsNum(c(0)) = ON_ AndAlso (strlen = 1 OrElse Not Me.IsNum(c(1))) Then
             c(0) = NumToZenkaku(c(0))
         End If
 
@@ -188,8 +188,8 @@ Public Class frmMain
             System.Windows.Forms.Application.DoEvents()
         Next
 
-        'n 桁目
-        If Me.IsNum(c(strlen - 1)) = ON_ AndAlso Not (Me.IsNum(c(strlen - 2))) Then
+        'n 桁目 (a text shorter than two characters was dealt with as the first)
+        If strlen > 1 AndAlso Me.IsNum(c(strlen - 1)) = ON_ AndAlso Not (Me.IsNum(c(strlen - 2))) Then
             c(strlen - 1) = NumToZenkaku(c(strlen - 1))
         End If
         Me.pbar.Value = 100
@@ -245,7 +245,8 @@ Public Class frmMain
                 c(i) = ","c
             End If
 
-            Me.pbar.Value = i * 100 \ (strlen - 1)
+            ' Max keeps a one-character text from dividing by zero.
+            Me.pbar.Value = i * 100 \ Math.Max(strlen - 1, 1)
             System.Windows.Forms.Application.DoEvents()
 
         Next

@@ -110,6 +110,11 @@ Public Class frmMainTests
         DropAndConvert(Sample)
         Assert.Equal(Converted, Preview())
         Assert.True(form.btnSave.Enabled)
+
+        DropAndConvert("5")
+        Assert.Equal("５", Preview())
+        DropAndConvert("")
+        Assert.Equal("", Preview())
     End Sub
 
     <Fact>
