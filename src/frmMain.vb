@@ -16,7 +16,8 @@ Public Class frmMain
     '
     Private s As String
     ''' <summary>
-    ''' One preview window is created once and reused for every file.
+    ''' One preview window is reused for every file; OpenText makes a new one only once the user
+    ''' has closed it.
     ''' </summary>
     Private frmPreview As New frmPreview
 
@@ -72,18 +73,22 @@ Public Class frmMain
         '保存
         Dim fileNum As Integer = FreeFile()
         ChangeEnabled(False)
-        ' Binary mode keeps whatever a longer file held beyond the new text, so an existing file
-        ' (the dialog has confirmed the overwrite) is removed first.
-        If GetFileExistence(Me.cdlSF.FileName) Then Kill(Me.cdlSF.FileName)
-        ' The legacy file functions read and write the text through the system default code page,
-        ' so the saved file uses the same encoding as the one that was read.
-        FileOpen(fileNum, Me.cdlSF.FileName, OpenMode.Binary)
-        FilePut(fileNum, s)
-        FileClose(fileNum)
+        ' A failed write still closes the file and turns the controls back on.
+        Try
+            ' Binary mode keeps whatever a longer file held beyond the new text, so an existing file
+            ' (the dialog has confirmed the overwrite) is removed first.
+            If GetFileExistence(Me.cdlSF.FileName) Then Kill(Me.cdlSF.FileName)
+            ' The legacy file functions read and write the text through the system default code page,
+            ' so the saved file uses the same encoding as the one that was read.
+            FileOpen(fileNum, Me.cdlSF.FileName, OpenMode.Binary)
+            FilePut(fileNum, s)
+        Finally
+            FileClose(fileNum)
+            ChangeEnabled(True)
+        End Try
 
         '保存完了を告げるビープ音
         Beep()
-        ChangeEnabled(True)
 
     End Sub
 
@@ -105,14 +110,20 @@ Public Class frmMain
 
         '開く
         Dim fileNum As Integer = FreeFile()
-        ChangeEnabled(False)
-        FileOpen(fileNum, filename, OpenMode.Binary)
+        ' A failed read still closes the file, and the controls are turned off only after the
+        ' read, so that a failure leaves them as they were.
+        Try
+            FileOpen(fileNum, filename, OpenMode.Binary)
 
-        '読み込みと閉じ込み
-        Me.s = InputString(fileNum, CInt(LOF(fileNum)))
-        FileClose(fileNum)
+            '読み込みと閉じ込み
+            Me.s = InputString(fileNum, CInt(LOF(fileNum)))
+        Finally
+            FileClose(fileNum)
+        End Try
+        ChangeEnabled(False)
 
         'プレビュー画面に表示
+        If Me.frmPreview.IsDisposed Then Me.frmPreview = New frmPreview
         With Me.frmPreview
             If s.Length >= 15000 Then
                 .txtPreview.Text = s.Substring(0, 15000)

@@ -103,6 +103,20 @@ Public Class frmMainTests
         form.Drop(New DataObject(DataFormats.FileDrop, {WriteFile(Sample), WriteFile("other")}))
         Assert.Equal(Sample, Preview())
         Assert.True(form.btnConvert.Enabled)
+
+        ' A file too long to read fails after it is opened; it is closed and nothing else changes.
+        Dim big As String = WriteFile("")
+        Using stream As New FileStream(big, FileMode.Open)
+            stream.SetLength(3L << 30)
+        End Using
+        Assert.Throws(Of OverflowException)(Sub() form.Drop(New DataObject(DataFormats.FileDrop, {big})))
+        IO.File.Open(big, FileMode.Open, FileAccess.ReadWrite, FileShare.None).Dispose()
+        Assert.True(form.btnOpen.Enabled AndAlso form.btnConvert.Enabled)
+        Assert.Equal(Sample, Preview())
+
+        Application.OpenForms.OfType(Of frmPreview)().Single().Close()
+        form.Drop(New DataObject(DataFormats.FileDrop, {WriteFile("other")}))
+        Assert.Equal("other", Preview())
     End Sub
 
     <Fact>
