@@ -268,7 +268,8 @@ Public Class frmMain
     ''' <summary>
     ''' This is called only where IsNum is true, so a non-digit here is a period or comma whose
     ''' option is on. chkNotZenkaku is hidden and unchecked by default; when it is checked, such
-    ''' characters come back unchanged.
+    ''' characters come back unchanged. Digits of other scripts, which Char.IsDigit also accepts,
+    ''' always come back unchanged.
     ''' </summary>
     Private Function NumToZenkaku(ByVal ch As Char) As Char
         Dim ON_ As Boolean = True
@@ -308,6 +309,7 @@ Public Class frmMain
                     Return ch
                 End If
         End Select
+        Return ch
 
     End Function
 
@@ -328,6 +330,9 @@ Public Class frmMain
     Private Sub frmMain_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles MyBase.DragDrop
         ' DragEnter accepts any data, so drops that are not files are ignored here.
         If e.Data.GetDataPresent(DataFormats.FileDrop) = False Then Return
+        ' The controls are off while a conversion runs; a file that its DoEvents let in here would
+        ' be overwritten by the old text when the conversion ends.
+        If Me.btnOpen.Enabled = False Then Return
 
         Dim filename As String
         ' Only the first dropped file is opened; the Return ends the loop after it.
