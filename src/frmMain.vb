@@ -165,8 +165,7 @@ Public Class frmMain
         Dim ON_ As Boolean = True
 
 
-        Dim c(strTarget.Length - 1) As Char
-        c = strTarget.ToCharArray()
+        Dim c() As Char = strTarget.ToCharArray()
 
         Dim i As Integer
         Dim strlen As Integer = UBound(c) + 1
