@@ -230,7 +230,7 @@ Module modStd
         Dim Exist As Boolean = False
         For Attributes As Integer = 0 To 31
             ' 上位 3 ビットをマスク処理して, 無効なファイル属性の値を除く.
-            If ((Attributes And &H8) <> &H8) Then
+            If ((Attributes And FileAttribute.Volume) <> FileAttribute.Volume) Then
                 If Dir(FullPath, Attributes) <> "" Then
                     Exist = True
                 End If
